@@ -1,0 +1,24 @@
+Friend NotInheritable Class CortesPracticasMappingProfile
+
+    Public Shared Function Map(dto As CortePracticasDTO) As CortePracticas
+
+        Return New CortePracticas(dto.Id, dto.Completado)
+
+    End Function
+
+    ''' <summary>
+    ''' Returns the base type Corte so that GetCortes can join every criterion kind into one list.
+    ''' Empty input gives an empty list.
+    ''' </summary>
+    Friend Shared Function MapList(listDTO As List(Of CortePracticasDTO)) As List(Of Corte)
+
+        Dim listCortes As New List(Of Corte)
+
+        For Each dto As CortePracticasDTO In listDTO
+            listCortes.Add(Map(dto))
+        Next
+        Return listCortes
+
+    End Function
+
+End Class
