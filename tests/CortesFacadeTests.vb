@@ -150,8 +150,9 @@ Public Class CortesFacadeTests
     End Sub
 
     ''' <summary>
-    ''' The averages at 8.0 and 9.0, 8 subjects preinscribed and one taken ahead (an English one is
-    ''' not counted) all pass; an average just under 9.0 from semester 9 does not.
+    ''' The averages at 8.0 and 9.0, 8 subjects preinscribed, one taken ahead (an English one is not
+    ''' counted) and a generation level complete through approved subjects all pass; an average just
+    ''' under 9.0 from semester 9 does not.
     ''' </summary>
     <Fact>
     Public Sub Habitat_UmbralesEnSusBordes()
