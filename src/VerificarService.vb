@@ -44,7 +44,7 @@ Friend Class VerificarService
 
             ' Load limits are checked before advancement, so a student over a limit gets the limit
             ' message.
-            If ValidaLimiteMaterias(alumno, materia.Clave, resultadoCorte) Then
+            If ValidaLimiteMaterias(alumno, materia, nivelGeneracion, resultadoCorte) Then
                 Return resultadoCorte
             End If
 
@@ -132,7 +132,7 @@ Friend Class VerificarService
     ''' Counts are of subjects already preinscribed. With 8 the request passes and becomes the
     ''' ninth; with 9 it is refused. Likewise, a third advanced subject is refused.
     ''' </summary>
-    Private Function ValidaLimiteMaterias(alumno As Alumno, claveMateria As Integer, ByRef corteResult As CorteResult) As Boolean
+    Private Function ValidaLimiteMaterias(alumno As Alumno, materia As Materia, nivelGeneracion As Short, ByRef corteResult As CorteResult) As Boolean
 
         Dim lockcount As String = String.Empty
 
@@ -143,7 +143,7 @@ Friend Class VerificarService
             Return True
         End If
 
-        If alumno.Avance.PreinscritasAdelantadas >= 2 Then
+        If alumno.Avance.PreinscritasAdelantadas >= 2 AndAlso materia.Nivel > nivelGeneracion AndAlso Not _lIngles.Contains(materia.Clave) Then
             corteResult.Caso2013 = Enumeradores.CASOS_2013.EXCEDE_LIM_MATERIAS
             corteResult.Condicion = Enumeradores.TIPOSCONDICION.NO_ADELANTAR
             corteResult.Mensaje = "excede el límite de 2 materias adelantadas."

@@ -108,12 +108,15 @@ Public Class CortesFacadeTests
 
     <Fact>
     Public Sub Habitat_LimitesDeCarga()
-        Materia(101, 4) : Materia(201, 5) : Materia(202, 5)
+        Materia(101, 4) : Materia(201, 5) : Materia(202, 5) : Materia(203, 5, area:=4)
         Alumno(1) : Alumno(2)
         Preinscritas(1, 1, 2, 3, 4, 5, 6, 7, 8, 9) : Preinscritas(2, 201, 202)
 
         Assert.Equal("EXCEDE_LIM_MATERIAS NO_LLEVAR_MAS_9 excede el límite de 9 materias por semestre.", Corte(HABITAT, 1, 5, 101, 4))
-        Assert.Equal("EXCEDE_LIM_MATERIAS NO_ADELANTAR excede el límite de 2 materias adelantadas.", Corte(HABITAT, 2, 5, 203, 5))
+        Assert.Equal("EXCEDE_LIM_MATERIAS NO_ADELANTAR excede el límite de 2 materias adelantadas.", Corte(HABITAT, 2, 5, 204, 5))
+        ' A subject that is not taken ahead, at the generation level or English, is not held by that limit.
+        Assert.Equal(SIN_BLOQUEO, Corte(HABITAT, 2, 5, 101, 4))
+        Assert.Equal(SIN_BLOQUEO, Corte(HABITAT, 2, 5, 203, 5))
     End Sub
 
     <Fact>
