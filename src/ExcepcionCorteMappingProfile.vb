@@ -7,10 +7,10 @@ Friend NotInheritable Class ExcepcionCorteMappingProfile
     ''' Keeps the concrete ExcepcionCorte type instead of Corte. Empty input gives an empty list.
     ''' </summary>
     Public Shared Function MapList(dtos As List(Of ExcepcionCorteDTO)) As List(Of ExcepcionCorte)
-        Dim encogidas As New List(Of ExcepcionCorte)
+        Dim listExcepciones As New List(Of ExcepcionCorte)
         For Each dto As ExcepcionCorteDTO In dtos
-            encogidas.Add(Map(dto))
+            listExcepciones.Add(Map(dto))
         Next
-        Return encogidas
+        Return listExcepciones
     End Function
 End Class
