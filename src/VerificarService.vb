@@ -134,8 +134,6 @@ Friend Class VerificarService
     ''' </summary>
     Private Function ValidaLimiteMaterias(alumno As Alumno, materia As Materia, nivelGeneracion As Short, ByRef corteResult As CorteResult) As Boolean
 
-        Dim lockcount As String = String.Empty
-
         If alumno.Avance.TotalPreinscritas >= 9 Then
             corteResult.Caso2013 = Enumeradores.CASOS_2013.EXCEDE_LIM_MATERIAS
             corteResult.Condicion = Enumeradores.TIPOSCONDICION.NO_LLEVAR_MAS_9
