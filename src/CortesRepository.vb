@@ -78,13 +78,12 @@ Friend Class CortesRepository
                        WHERE  clave_area = 4
                        OR nombre LIKE 'INGLES%'"
 
-        ' The query takes no parameters, so a typed Nothing is passed in place of a parameter
-        ' dictionary.
+        ' The query takes no parameters.
         Return CType(_consultor.Ejecutar(
             query,
             False,
             SqlHelper.Enumeradores.TipoResultado.Tabla,
-            CType(Nothing, Dictionary(Of String, Object))
+            Nothing
             ), DataTable)
 
     End Function
