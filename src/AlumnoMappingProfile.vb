@@ -4,8 +4,7 @@ Friend NotInheritable Class AlumnoMappingProfile
         ' Argument order must match the Avance constructor, because all five counters are Int16
         ' and a swap still compiles.
         Dim avance As New Avance(dto.TotalMateriasNivelGeneracion, dto.AprobadasNivelGeneracion, dto.TotalPreinscritas, dto.PreinscritasNivelGeneracion, dto.PreinscritasAdelantadas)
-        Dim alumno As New Alumno(dto.ClaveUnica, dto.Carrera, dto.Plan, dto.Generacion, dto.AreaEspecializacion, dto.TipoIngreso, dto.NivelLlevar, dto.Promedio, avance)
-        Return alumno
+        Return New Alumno(dto.ClaveUnica, dto.Carrera, dto.Plan, dto.Generacion, dto.AreaEspecializacion, dto.TipoIngreso, dto.NivelLlevar, dto.Promedio, avance)
 
     End Function
 End Class

@@ -57,9 +57,7 @@ Public Class CortesQuery
         End If
 
         ' Convert.ToInt32 throws on a DBNull clave_materia.
-        Dim clavesIngles = resultados.AsEnumerable().Select(Function(r) Convert.ToInt32(r("clave_materia"))).ToList()
-
-        Return clavesIngles
+        Return resultados.AsEnumerable().Select(Function(r) Convert.ToInt32(r("clave_materia"))).ToList()
 
     End Function
 
